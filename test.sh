@@ -1,0 +1,8 @@
+#!/usr/bin/env bash
+# Builds the program and its tests and runs them (needs a display: use xvfb-run when there is none).
+set -euo pipefail
+cd "$(dirname "$0")"
+bash db/setup.sh
+dotnet build -v q -nologo tests/YA0210.Tests.vbproj
+MONO_IOMAP=all mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+  tests/bin/Debug/net48/YA0210.Tests.dll -parallel none

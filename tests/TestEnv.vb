@@ -1,0 +1,46 @@
+''' <summary>
+''' What the tests share: a fresh test database made from db/schema.sql, a folder that stands for
+''' the exe's folder, and calls of the program's private methods as the program itself makes them.
+''' </summary>
+Public Module TestEnv
+    Public ReadOnly ConnectionString As String =
+        If(Environment.GetEnvironmentVariable("YA0210_TEST_DB"), "Host=127.0.0.1;Port=5432;Database=ya0210_test;Username=ya0210;Password=ya0210")
+
+    ''' <summary>Recreates every table of db/schema.sql in the test database and runs the given SQL.</summary>
+    Public Sub ResetDatabase(Optional ByVal strSQL As String = "")
+        Using cnn As New Npgsql.NpgsqlConnection(ConnectionString)
+            cnn.Open()
+            Dim cmd As New Npgsql.NpgsqlCommand("DROP SCHEMA public CASCADE; CREATE SCHEMA public;" &
+                System.IO.File.ReadAllText(RepoPath("db/schema.sql")) & strSQL, cnn)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function RepoPath(ByVal strRel As String) As String
+        Dim dir As New System.IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not System.IO.File.Exists(System.IO.Path.Combine(dir.FullName, "db/schema.sql"))
+            dir = dir.Parent
+        End While
+        Return System.IO.Path.Combine(dir.FullName, strRel)
+    End Function
+
+    ''' <summary>A new empty folder with an INI subfolder, set as gstrAPL_PATH.</summary>
+    Public Function NewAppFolder() As String
+        Dim strDir As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "ya0210_" & Guid.NewGuid().ToString("N"))
+        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(strDir, "INI"))
+        gstrAPL_PATH = strDir
+        Return strDir
+    End Function
+
+    ''' <summary>Calls a private method of obj (or of the module when obj is a Type).</summary>
+    Public Function CallPrivate(ByVal obj As Object, ByVal strName As String, ParamArray args() As Object) As Object
+        Dim t As Type = If(TypeOf obj Is Type, CType(obj, Type), obj.GetType())
+        Dim mi = t.GetMethod(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or
+                             Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static)
+        Try
+            Return mi.Invoke(If(TypeOf obj Is Type, Nothing, obj), args)
+        Catch ex As Reflection.TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+End Module
