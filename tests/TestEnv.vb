@@ -44,3 +44,29 @@ Public Module TestEnv
         End Try
     End Function
 End Module
+
+''' <summary>Answers the message boxes that the program shows, so that tests run unattended.</summary>
+Public Module MessageBoxes
+    ''' <summary>Runs action, closing each message box it shows; returns their texts in order.</summary>
+    Public Function CaptureMessages(ByVal action As Action) As List(Of String)
+        Dim lstMsg As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    Dim fld = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    If fld IsNot Nothing Then
+                        lstMsg.Add(CStr(fld.GetValue(frm)))
+                        frm.Close()
+                    End If
+                Next
+            End Sub
+        tmr.Start()
+        Try
+            action()
+        Finally
+            tmr.Stop()
+        End Try
+        Return lstMsg
+    End Function
+End Module
