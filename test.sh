@@ -4,5 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 bash db/setup.sh
 dotnet build -v q -nologo tests/YA0210.Tests.vbproj
-MONO_IOMAP=all mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-  tests/bin/Debug/net48/YA0210.Tests.dll -parallel none
+# The runner sits beside the tests, so that the program's start folder (Application.StartupPath)
+# is the tests' folder with its INI folder.
+cp "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/* tests/bin/Debug/net48/
+MONO_IOMAP=all mono tests/bin/Debug/net48/xunit.console.exe tests/bin/Debug/net48/YA0210.Tests.dll -parallel none

@@ -32,6 +32,19 @@ Public Module TestEnv
         Return strDir
     End Function
 
+    ''' <summary>Gives the program's shared objects and work tables back their starting state.</summary>
+    Public Sub NewGlobals()
+        gobjCommDB = New clsCommDB : gobjTenpo = New clsTenpo : gobjBumon = New clsBumon
+        gobjTanto = New clsTanto : gobjSystm = New clsSystm : gobjSyohn = New clsSyohn
+        gobjKyaku = New clsKyaku : gobjSNAME = New clsSNAME : gobjSIIRE = New clsSIIRE
+        gobjMAKER = New clsMAKER : gFrmMs_Get = New FrmMs_Get : gFrmモニター明細 = New Frmモニター明細
+        gFrmプリント範囲 = New Frmプリント範囲.mFrmプリント範囲 : mcnnMate = New Npgsql.NpgsqlConnection()
+        gdtbMain = New DataTable : gdtbSyohn_H = New DataTable : gdtbKyaku_H = New DataTable
+        gdtbBumon = New DataTable : gdtbSiire = New DataTable : gdtbMaker = New DataTable
+        gdtbColor = New DataTable : gdtbSize = New DataTable : gdtbkisetu = New DataTable
+        gdtbSIZEPAT = New DataTable
+    End Sub
+
     ''' <summary>Calls a private method of obj (or of the module when obj is a Type).</summary>
     Public Function CallPrivate(ByVal obj As Object, ByVal strName As String, ParamArray args() As Object) As Object
         Dim t As Type = If(TypeOf obj Is Type, CType(obj, Type), obj.GetType())
