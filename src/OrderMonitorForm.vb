@@ -1,5 +1,5 @@
 ''' <summary>
-''' Hidden host form: the designer makes it disabled, tiny and without a control box. Load prepares
+''' Hidden host form: the designer makes it tiny and without a control box. Load prepares
 ''' the database and layout. Shown hands everything to the range form and closes this form when that
 ''' one closes.
 ''' </summary>
@@ -291,6 +291,8 @@ Public Class OrderMonitorForm
     ''' </summary>
     Private Sub FrmYA0210_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Dim i As Integer
+        ' Load closed the form when the layout file could not be read (message 90).
+        If Me.IsDisposed Then Exit Sub
 
         'イベント定義
         With gFrmプリント範囲
