@@ -1,5 +1,5 @@
 ''' <summary>
-''' Hidden host form: the designer makes it tiny and without a control box. Load prepares
+''' Hidden host form: the designer makes it disabled, tiny and without a control box. Load prepares
 ''' the database and layout. Shown hands everything to the range form and closes this form when that
 ''' one closes.
 ''' </summary>
@@ -453,6 +453,7 @@ Public Class OrderMonitorForm
             ' ShowDialog blocks until the range form closes. Me.Close then closes this form, and
             ' its FormClosed saves the settings.
             .ShowDialog()
+            Me.Enabled = True                   ' Mono ignores Close on a disabled form
             Me.Close()
         End With
     End Sub
@@ -517,6 +518,7 @@ Public Class OrderMonitorForm
                     End If
                 End With
                 srdXML画面定義.Close()
+                Me.Enabled = True               ' Mono ignores Close on a disabled form
                 Me.Close()
             End Try
         Else
