@@ -964,7 +964,7 @@ Public Class RptYA0210_Out
                 Select Case i
                     Case 1 '店舗
                         ' The store row is added when its flag is 1 or when gintIni処理店舗 is not
-                        ' 99999. In the second case only From is stored. A flag of 10 together
+                        ' 99999. In the second case only From is stored. A flag of 10 or 11 together
                         ' with a value other than 99999 adds both this row and the one below.
                         If .gudt項目Data(i).mintFlag = 1 Or gintIni処理店舗 <> 99999 Then
                             intJ = intJ + 1
@@ -985,7 +985,7 @@ Public Class RptYA0210_Out
                             dtbTitle.Rows.Add(drw)
                         End If
 
-                        If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 10 Then
+                        If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 11 Then
                             intJ = intJ + 1
                             drw = dtbTitle.NewRow
 
