@@ -179,9 +179,16 @@ Public Class RangeScreenTests
                 Assert.Equal("自由選択", frm.Controls.OfType(Of Button)().Single().Text)
                 Assert.Equal(2, frm.gFrm店舗選択.mintTenpo_Max)
                 frm.gFrm店舗選択.Controls.OfType(Of CheckedListBox)().Single().SetItemChecked(1, True)
-                CallPrivate(mhost, "subモニター明細_共通項目作成")
-                Assert.Equal({2}, gFrmモニター明細.mudtTENPO_SET)
-                Assert.True(gFrmモニター明細.gPara基本(3).blnWhereFlag)
+                ' One order line in each store on the order date of the screen.
+                Dim cmd As New Npgsql.NpgsqlCommand("INSERT INTO SNAME VALUES (1, 701, 1, 'S', 1);" &
+                    "INSERT INTO HACHU_M SELECT 1, t, @D, @D, 1, 100 + t, 1, 1, 100, 1000, 10, 1, 0, 0, 0, 0, 'A', '', 701, 1, 1, 2, 100, 200, 100, 200, 0 FROM generate_series(1, 2) t", gobjCommDB.mcnnMate)
+                cmd.Parameters.AddWithValue("D", gintSTART_Date)
+                cmd.ExecuteNonQuery()
+                gFrmモニター明細.gcnnMate = gobjCommDB.mcnnMate
+                gdtbMain = New DataTable
+                CallPrivate(mhost, "subMainDataTable_Set")
+                Assert.True(CallPrivate(mhost, "Fncデータ取得実行"))
+                Assert.Equal({2}, gdtbMain.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("TENPO"))).ToArray())
             End Sub,
             Sub() gudt項目Data(1).mintFlag = 10)
     End Sub

@@ -63,6 +63,7 @@ Public Module MessageBoxes
     ''' <summary>Runs action, closing each message box it shows; returns their texts in order.</summary>
     Public Function CaptureMessages(ByVal action As Action) As List(Of String)
         Dim lstMsg As New List(Of String)
+        Dim lstBox As New List(Of Form)
         Dim tmr As New Timer With {.Interval = 50}
         AddHandler tmr.Tick,
             Sub()
@@ -70,6 +71,7 @@ Public Module MessageBoxes
                     Dim fld = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                     If fld IsNot Nothing Then
                         lstMsg.Add(CStr(fld.GetValue(frm)))
+                        lstBox.Add(frm)
                         frm.Close()
                     End If
                 Next
@@ -79,6 +81,8 @@ Public Module MessageBoxes
             action()
         Finally
             tmr.Stop()
+            ' Mono leaves a closed message box undisposed, and its later finalizer can crash the run.
+            lstBox.ForEach(Sub(frm) frm.Dispose())
         End Try
         Return lstMsg
     End Function
