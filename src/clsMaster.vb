@@ -15,10 +15,9 @@ Public MustInherit Class clsMaster
         Return fncDataTable_Fill(dtb, "SELECT CD, NM FROM " & mstrTable & " WHERE KAISYA = @KAISYA ORDER BY CD")
     End Function
 
-    Protected Function fncDataTable_Fill(ByVal dtb As DataTable, ByVal strSQL As String, ParamArray prms() As Npgsql.NpgsqlParameter) As Boolean
+    Protected Function fncDataTable_Fill(ByVal dtb As DataTable, ByVal strSQL As String) As Boolean
         Dim cmd As New Npgsql.NpgsqlCommand(strSQL, mcnnMate)
         cmd.Parameters.AddWithValue("KAISYA", mintKaisya)
-        cmd.Parameters.AddRange(prms)
         dtb.Clear()
         Using rdr As Npgsql.NpgsqlDataReader = cmd.ExecuteReader()
             While rdr.Read()
