@@ -69,9 +69,9 @@ Public Module MessageBoxes
             Sub()
                 For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                     Dim fld = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    ' Under a window manager a box may take more than one Close: its text counts once.
                     If fld IsNot Nothing Then
-                        lstMsg.Add(CStr(fld.GetValue(frm)))
-                        lstBox.Add(frm)
+                        If Not lstBox.Contains(frm) Then lstMsg.Add(CStr(fld.GetValue(frm))) : lstBox.Add(frm)
                         frm.Close()
                     End If
                 Next
