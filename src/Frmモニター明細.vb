@@ -111,7 +111,8 @@ Public Class Frmモニター明細
             gdtbOutTableM = dtb
             gblnCancel = False
         End If
-        Close()
+        ' Under Mono, Close is ignored until the window manager has made this dialog active; DialogResult is not.
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btn中止_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn中止.Click

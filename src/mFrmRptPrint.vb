@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Runs RptYA0210_Out on gdtbMain and, by gintPrintType, shows it (1), prints it (2) or exports it
 ''' as PDF (3). The report is made when the form loads, because it reads gdtbMain when it is created.
+''' Printing and PDF end the dialog by DialogResult, since Mono ignores a Close before the window is active.
 ''' </summary>
 Public Class mFrmRptPrint
     Inherits System.Windows.Forms.Form
@@ -21,10 +22,10 @@ Public Class mFrmRptPrint
                 Me.Controls.Add(New DataDynamics.ActiveReports.Viewer With {.Dock = DockStyle.Fill, .Document = rpt.Document})
             Case 2  '即印字（プリンター未設定時は既定のプリンター）
                 rpt.Document.Print(gstrPrinterNm)
-                Me.Close()
+                Me.DialogResult = DialogResult.OK
             Case 3  'ＰＤＦ
                 rpt.Document.ExportPdf(gobjCommDB.mstrCSV_Write_File_Name)
-                Me.Close()
+                Me.DialogResult = DialogResult.OK
         End Select
     End Sub
 End Class

@@ -119,6 +119,8 @@ Public Class FetchTests
             RemoveHandler gFrmモニター明細.Shown, hdl
         End Try
         Assert.Empty(lstMsg)
+        ' The next fetch after 中止 runs as usual.
+        Assert.Equal("1,3,2", Fetch())
         Prepare("DROP TABLE HACHU_M;")
         Assert.Equal("", Fetch(lstMsg))
         Assert.Contains("hachu_m", Assert.Single(lstMsg))

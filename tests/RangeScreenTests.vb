@@ -1,12 +1,12 @@
 ''' <summary>The range screen (jobs 1, 2, 9, 10 and 13) as OrderMonitorForm's Shown shows it.</summary>
 Public Class RangeScreenTests
-    Private mhost As OrderMonitorForm
+    Friend mhost As OrderMonitorForm
 
     ''' <summary>
     ''' Shows the range screen through OrderMonitorForm's Shown, on the test database and the default
     ''' layout (changed by setLayout), runs act once it is shown, then closes it.
     ''' </summary>
-    Private Sub RunScreen(ByVal act As Action(Of Frmプリント範囲.mFrmプリント範囲), Optional ByVal setLayout As Action = Nothing)
+    Friend Sub RunScreen(ByVal act As Action(Of Frmプリント範囲.mFrmプリント範囲), Optional ByVal setLayout As Action = Nothing)
         ResetDatabase("INSERT INTO TENPO VALUES (1, 1, '本店'), (1, 2, '駅前店'); INSERT INTO TANTO VALUES (1, 1, '山田'), (1, 42, '鈴木');")
         Dim cnn As New Npgsql.NpgsqlConnection(ConnectionString)
         cnn.Open()
@@ -49,7 +49,18 @@ Public Class RangeScreenTests
         If exAct IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(exAct).Throw()
     End Sub
 
-    Private Shared Sub Press(ByVal frm As Form, ByVal k As Keys)
+    ''' <summary>One order line in each store on the order date of the screen, for the fetch of RunScreen's act.</summary>
+    Friend Sub AddOrderLines()
+        Dim cmd As New Npgsql.NpgsqlCommand("INSERT INTO SNAME VALUES (1, 701, 1, 'S', 1);" &
+            "INSERT INTO HACHU_M SELECT 1, t, @D, @D, 1, 100 + t, 1, 1, 100, 1000, 10, 1, 0, 0, 0, 0, 'A', '', 701, 1, 1, 2, 100, 200, 100, 200, 0 FROM generate_series(1, 2) t", gobjCommDB.mcnnMate)
+        cmd.Parameters.AddWithValue("D", gintSTART_Date)
+        cmd.ExecuteNonQuery()
+        gFrmモニター明細.gcnnMate = gobjCommDB.mcnnMate
+        gdtbMain = New DataTable
+        CallPrivate(mhost, "subMainDataTable_Set")
+    End Sub
+
+    Friend Shared Sub Press(ByVal frm As Form, ByVal k As Keys)
         CallPrivate(frm, "OnKeyDown", New KeyEventArgs(k))
     End Sub
 
@@ -179,14 +190,7 @@ Public Class RangeScreenTests
                 Assert.Equal("自由選択", frm.Controls.OfType(Of Button)().Single().Text)
                 Assert.Equal(2, frm.gFrm店舗選択.mintTenpo_Max)
                 frm.gFrm店舗選択.Controls.OfType(Of CheckedListBox)().Single().SetItemChecked(1, True)
-                ' One order line in each store on the order date of the screen.
-                Dim cmd As New Npgsql.NpgsqlCommand("INSERT INTO SNAME VALUES (1, 701, 1, 'S', 1);" &
-                    "INSERT INTO HACHU_M SELECT 1, t, @D, @D, 1, 100 + t, 1, 1, 100, 1000, 10, 1, 0, 0, 0, 0, 'A', '', 701, 1, 1, 2, 100, 200, 100, 200, 0 FROM generate_series(1, 2) t", gobjCommDB.mcnnMate)
-                cmd.Parameters.AddWithValue("D", gintSTART_Date)
-                cmd.ExecuteNonQuery()
-                gFrmモニター明細.gcnnMate = gobjCommDB.mcnnMate
-                gdtbMain = New DataTable
-                CallPrivate(mhost, "subMainDataTable_Set")
+                AddOrderLines()
                 Assert.True(CallPrivate(mhost, "Fncデータ取得実行"))
                 Assert.Equal({2}, gdtbMain.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("TENPO"))).ToArray())
             End Sub,

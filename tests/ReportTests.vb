@@ -167,6 +167,34 @@ Public Class ReportTests
         Assert.Equal(1, gobjCommDB.mintPrintSEQ_999)
     End Sub
 
+    ''' <summary>F6 twice on the range screen as the program shows it: each fetches, prints and frees the screen.</summary>
+    <Fact>
+    Public Sub F6PrintsAgainInTheSameRun()
+        Dim scr As New RangeScreenTests
+        scr.RunScreen(
+            Sub(frm)
+                scr.AddOrderLines()
+                gstrPrinterNm = "YA0210_" & Guid.NewGuid().ToString("N")
+                ' A fetch or print window still open after 10 seconds is closed, and the test fails.
+                Dim lstStuck As New List(Of String)
+                Dim tmr As New Timer With {.Interval = 10000}
+                AddHandler tmr.Tick, Sub()
+                                         For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is mFrmRptPrint OrElse TypeOf x Is Frmモニター明細).ToList()
+                                             lstStuck.Add(f.GetType().Name) : f.DialogResult = DialogResult.Cancel
+                                         Next
+                                     End Sub
+                tmr.Start()
+                For intTimes As Integer = 1 To 2
+                    frm.CntFP.mcntFPstrMsg = ""
+                    RangeScreenTests.Press(frm, Keys.F6)
+                    Assert.Equal("印刷が終了しました。", frm.CntFP.mcntFPstrMsg)
+                    Assert.Equal(intTimes, IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetTempPath(), gstrPrinterNm), "*.pdf").Length)
+                Next
+                tmr.Stop()
+                Assert.Empty(lstStuck)
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub F7WritesThePdfToTheChosenFile()
         AddLine(1, 101, 1, 3, 4, 1500, 2980)
