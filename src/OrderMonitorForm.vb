@@ -1358,7 +1358,7 @@ Public Class OrderMonitorForm
         ''プログラムＩＤがあるとcsvの取り込みに影響があるため削除'
 
         '  タイトル
-        strCSV_Write_Data = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "(" & gstrPGMID & ")" & vbCrLf   'ADD 2014/12/01 タイトル追記
+        strCSV_Write_Data = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "(" & gstrPGMID & ")"   'ADD 2014/12/01 タイトル追記
 
         ' The write order is fixed: title line, then the column header line, then one line per
         ' gdtbMain row. Only this first write passes False as the second argument; every later

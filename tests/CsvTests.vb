@@ -46,10 +46,10 @@ Public Class CsvTests
 
         Dim strLines() As String = System.IO.File.ReadAllLines(strFile, System.Text.Encoding.GetEncoding("Shift_JIS"))
         Assert.Equal("発注モニター(YA0210)", strLines(0))
-        Assert.StartsWith("店舗 :,店舗名称,発注日付,納品日付,区分,伝票番号,発注先,発注先名称,ブランド,ブランド名称,発注方法,特売,担当者番号,税区分,品番,部門,部門名称,カラー,委託,明細1ｻｲｽﾞ,明細1数量,明細2ｻｲｽﾞ,", strLines(2))
-        Assert.Equal("1,本店,20261216,20261223,仕入,10001,200,大阪繊維,1000,ブルーライン,ＪＣＡ,,42,総額仕入,BL-1,10,紳士服,白,,S,2,M,3,,0,,0,,0,,0,,0,,0,,0,,0,5,1500,7500,2980,14900,1,", strLines(3))
-        Assert.StartsWith("1,本店,20261216,20261223,返品,10002,100,東京アパレル,1000,ブルーライン,ＦＡＸ,,1,外税仕入,", strLines(4))
-        Assert.Equal(5, strLines.Length)
+        Assert.StartsWith("店舗 :,店舗名称,発注日付,納品日付,区分,伝票番号,発注先,発注先名称,ブランド,ブランド名称,発注方法,特売,担当者番号,税区分,品番,部門,部門名称,カラー,委託,明細1ｻｲｽﾞ,明細1数量,明細2ｻｲｽﾞ,", strLines(1))
+        Assert.Equal("1,本店,20261216,20261223,仕入,10001,200,大阪繊維,1000,ブルーライン,ＪＣＡ,,42,総額仕入,BL-1,10,紳士服,白,,S,2,M,3,,0,,0,,0,,0,,0,,0,,0,,0,5,1500,7500,2980,14900,1,", strLines(2))
+        Assert.StartsWith("1,本店,20261216,20261223,返品,10002,100,東京アパレル,1000,ブルーライン,ＦＡＸ,,1,外税仕入,", strLines(3))
+        Assert.Equal(4, strLines.Length)
         Assert.Equal(mstrDir, gstrIniCSV_WRITE_PATHLast)
     End Sub
 
