@@ -184,13 +184,16 @@ Public Class ReportTests
                                          Next
                                      End Sub
                 tmr.Start()
-                For intTimes As Integer = 1 To 2
-                    frm.CntFP.mcntFPstrMsg = ""
-                    RangeScreenTests.Press(frm, Keys.F6)
-                    Assert.Equal("印刷が終了しました。", frm.CntFP.mcntFPstrMsg)
-                    Assert.Equal(intTimes, IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetTempPath(), gstrPrinterNm), "*.pdf").Length)
-                Next
-                tmr.Stop()
+                Try
+                    For intTimes As Integer = 1 To 2
+                        frm.CntFP.mcntFPstrMsg = ""
+                        RangeScreenTests.Press(frm, Keys.F6)
+                        Assert.Equal("印刷が終了しました。", frm.CntFP.mcntFPstrMsg)
+                        Assert.Equal(intTimes, IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetTempPath(), gstrPrinterNm), "*.pdf").Length)
+                    Next
+                Finally
+                    tmr.Stop()
+                End Try
                 Assert.Empty(lstStuck)
             End Sub)
     End Sub
