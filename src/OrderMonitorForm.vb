@@ -1628,13 +1628,12 @@ Public Class OrderMonitorForm
             strCSV_Write_Data = strCSV_Write_Data & Format(CInt(dtRow_Master.Item("KOSU")), "#0") & ","
             ' The unit price is also rounded by CInt: DKIN 99.5 is written as 100 and 98.5 as 98.
             strCSV_Write_Data = strCSV_Write_Data & Format(CInt(dtRow_Master.Item("DKIN")), "#0") & ","
-            ' CInt rounds KOSU and DKIN to whole numbers before multiplying, using banker's
-            ' rounding, so the total can differ from the exact product. Example: KOSU 3 and DKIN
-            ' 1250.5 give 3 × 1250 = 3750, not 3751.5.
-            strCSV_Write_Data = strCSV_Write_Data & Format(CInt(dtRow_Master.Item("KOSU")) * CInt(dtRow_Master.Item("DKIN")), "#0") & ","
+            ' The totals are the exact Decimal products, rounded only when written: KOSU 3 and DKIN
+            ' 1250.4 give 3751.2, written as 3751.
+            strCSV_Write_Data = strCSV_Write_Data & Format(CDec(dtRow_Master.Item("KOSU")) * CDec(dtRow_Master.Item("DKIN")), "#0") & ","
 
             strCSV_Write_Data = strCSV_Write_Data & Format(CInt(dtRow_Master.Item("UKIN")), "#0") & ","
-            strCSV_Write_Data = strCSV_Write_Data & Format(CInt(dtRow_Master.Item("KOSU")) * CInt(dtRow_Master.Item("UKIN")), "#0") & ","
+            strCSV_Write_Data = strCSV_Write_Data & Format(CDec(dtRow_Master.Item("KOSU")) * CDec(dtRow_Master.Item("UKIN")), "#0") & ","
             ' Every data line ends with a comma after KISETU, so each line carries one empty
             ' trailing field.
             strCSV_Write_Data = strCSV_Write_Data & Format(CInt(dtRow_Master.Item("KISETU")), "#0") & ","

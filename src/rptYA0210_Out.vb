@@ -698,13 +698,12 @@ Public Class RptYA0210_Out
         Me.Fields("KOSU").Value = Format(CInt(Row_M("KOSU")), "#,##0")
 
         Me.Fields("DKIN").Value = Format(CInt(Row_M("DKIN")), "#,##0")
-        ' Line totals are computed here as KOSU × DKIN, not read from the row, and the product is
-        ' an Integer. Example: 12 × 1,500 = 18,000 prints as "18,000". A product above
-        ' 2,147,483,647 raises OverflowException and stops the report.
-        Me.Fields("DKEI").Value = Format(CInt(Row_M("KOSU")) * CInt(Row_M("DKIN")), "#,##0")
+        ' Line totals are computed here as KOSU × DKIN, not read from the row, as an exact Decimal
+        ' rounded only when printed. Example: 12 × 1,500.4 = 18,004.8 prints as "18,005".
+        Me.Fields("DKEI").Value = Format(CDec(Row_M("KOSU")) * CDec(Row_M("DKIN")), "#,##0")
         Me.Fields("UKIN").Value = Format(CInt(Row_M("UKIN")), "#,##0")
         ' Same rule as DKEI, using the selling price UKIN: 12 × 2,000 = 24,000 prints as "24,000".
-        Me.Fields("UKEI").Value = Format(CInt(Row_M("KOSU")) * CInt(Row_M("UKIN")), "#,##0")
+        Me.Fields("UKEI").Value = Format(CDec(Row_M("KOSU")) * CDec(Row_M("UKIN")), "#,##0")
 
         'データの移動
         mintI += 1
