@@ -2087,6 +2087,7 @@ Public Class OrderMonitorForm
                 Case 17
                     frmYA0210_Setting = New FrmYA0210_設定
                     frmYA0210_Setting.ShowDialog()
+                    frmYA0210_Setting.Dispose()
                     frmYA0210_Setting = Nothing
                     .CntFP.cntsubFP_Disp(1)
 
@@ -2104,6 +2105,7 @@ Public Class OrderMonitorForm
                             ' 6, 3 for key 7.
                             gintPrintType = 1
                             objFrmRptPrint.ShowDialog()
+                            objFrmRptPrint.Dispose()
                             objFrmRptPrint = Nothing
                         End If
 
@@ -2124,6 +2126,7 @@ Public Class OrderMonitorForm
                             gFrmプリント範囲.CntFP.Refresh()             '★ 2012/02/17
 
                             objFrmRptPrint.ShowDialog()
+                            objFrmRptPrint.Dispose()
                             objFrmRptPrint = Nothing
 
                             With gobjCommDB                                   '★ 2012/02/17
@@ -2156,6 +2159,7 @@ Public Class OrderMonitorForm
                             If intPdfStatus = 0 Then
                                 gintPrintType = 3
                                 objFrmRptPrint.ShowDialog()
+                                objFrmRptPrint.Dispose()
                                 objFrmRptPrint = Nothing
                             End If
                         Else
