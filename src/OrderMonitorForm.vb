@@ -289,7 +289,7 @@ Public Class OrderMonitorForm
     ''' Sets up the range form and shows it modally. That form is the whole user interface. When it
     ''' closes, this hidden form closes too and the run ends.
     ''' </summary>
-    Private Sub FrmYA0210_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub OrderMonitorForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Dim i As Integer
         ' Load closed the form when the layout file could not be read (message 90).
         If Me.IsDisposed Then Exit Sub
@@ -442,7 +442,7 @@ Public Class OrderMonitorForm
 
             .subFkey_Function()
             subCommand_処理()
-            SUBMaseter_NM_Table()                      'マスターテーブルの定義
+            SUBMaster_NM_Table()                      'マスターテーブルの定義
             ' Boxes 1 to 3 of checkbox group 1 start ticked. With the default layout these are 伝票,
             ' ＪＣＡ and ＦＡＸ.
             .gudtチェックボックス項目Data(1).mblnchkNm1_Chk = True
@@ -467,10 +467,10 @@ Public Class OrderMonitorForm
     Private Sub subCommand_処理()
         'gint処理タイプ：初期起動(01)，信頼チェック(02) , 精度測定(03)、ADDマスター更新(04)
         '20111129 参考追記　ここで処理を呼び分けれます。
-        If gudtCommandData(1).mstrConnand = "" Then
+        If gudtCommandData(1).mstrCommand = "" Then
             gint処理タイプ = 0
         Else
-            gint処理タイプ = Val(gudtCommandData(1).mstrConnand)
+            gint処理タイプ = Val(gudtCommandData(1).mstrCommand)
         End If
         '******************************************************************************
 
@@ -906,15 +906,15 @@ Public Class OrderMonitorForm
         For i_dx = dataLen To upperBound_i
             Select Case i_dx
                 Case 0
-                    gudtCommandData(1).mstrConnand = strData(0)
+                    gudtCommandData(1).mstrCommand = strData(0)
                 Case 1
-                    gudtCommandData(2).mstrConnand = strData(1)
+                    gudtCommandData(2).mstrCommand = strData(1)
                 Case 2
-                    gudtCommandData(3).mstrConnand = strData(2)
+                    gudtCommandData(3).mstrCommand = strData(2)
                 Case 3
-                    gudtCommandData(4).mstrConnand = strData(3)
+                    gudtCommandData(4).mstrCommand = strData(3)
                 Case 4
-                    gudtCommandData(5).mstrConnand = strData(4)
+                    gudtCommandData(5).mstrCommand = strData(4)
             End Select
         Next
     End Sub
@@ -961,8 +961,8 @@ Public Class OrderMonitorForm
     End Sub
 #End Region
 
-#Region " マスターテーブルの定義 : SUBMaseter_NM_Table"
-    Private Sub SUBMaseter_NM_Table()
+#Region " マスターテーブルの定義 : SUBMaster_NM_Table"
+    Private Sub SUBMaster_NM_Table()
         ' Must run after subXml_to_項目Data, because the supplier, colour, size and season tables
         ' read mintHome of items 7 and 17 to 19.
         subGetBumonNM()             '部門名取得

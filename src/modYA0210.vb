@@ -216,7 +216,7 @@ Public Module modYA0210
     End Structure
 
     Public Structure udtCommandData
-        Public mstrConnand As String
+        Public mstrCommand As String
     End Structure
 
     Public gudt項目Data(23) As udt項目Data
@@ -258,7 +258,7 @@ Public Module modYA0210
         Return fncNm_Get(gdtbSize, intCd)
     End Function
 
-    ''' <summary>NM of the row whose CD is intCd in a table of SUBMaseter_NM_Table; "" when unknown.</summary>
+    ''' <summary>NM of the row whose CD is intCd in a table of SUBMaster_NM_Table; "" when unknown.</summary>
     Private Function fncNm_Get(ByVal dtb As DataTable, ByVal intCd As Integer) As String
         Dim dtrow As DataRow = dtb.Rows.Find(intCd)
         If dtrow Is Nothing Then

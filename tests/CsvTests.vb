@@ -18,7 +18,7 @@ Public Class CsvTests
         Dim frm As New OrderMonitorForm
         CallPrivate(frm, "subXml_画面定義_Read")
         CallPrivate(frm, "subMainDataTable_Set")
-        CallPrivate(frm, "SUBMaseter_NM_Table")
+        CallPrivate(frm, "SUBMaster_NM_Table")
         gHeaderTitle = gudt項目Data(0).mstrMemo1.TrimEnd
         gintIniCSV_WRITE_Last = 1
         gdtbMain.Rows.Add(New Object() {1, 20261216, 1, 200, 10001, 1, 20261223, 1000, 42})

@@ -45,7 +45,7 @@ Public Class RangeScreenTests
                 If frm.Visible Then frm.Close()
             End Sub
         tmr.Start()
-        CallPrivate(mhost, "FrmYA0210_Shown", mhost, EventArgs.Empty)
+        CallPrivate(mhost, "OrderMonitorForm_Shown", mhost, EventArgs.Empty)
         If exAct IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(exAct).Throw()
     End Sub
 

@@ -31,7 +31,7 @@ Public Class ReportTests
         gdtbSize = New DataTable
         gdtbkisetu = New DataTable
         CallPrivate(mfrm, "subMainDataTable_Set")
-        CallPrivate(mfrm, "SUBMaseter_NM_Table")
+        CallPrivate(mfrm, "SUBMaster_NM_Table")
         gFrmプリント範囲.gudt項目Data = gudt項目Data
         gFrmプリント範囲.lbl年月.Visible = False
     End Sub

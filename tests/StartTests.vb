@@ -26,7 +26,7 @@ Public Class StartTests
                 NewGlobals()
                 Dim frm As New OrderMonitorForm
                 CallPrivate(frm, "OrderMonitorForm_Load", frm, EventArgs.Empty)
-                CallPrivate(frm, "SUBMaseter_NM_Table")
+                CallPrivate(frm, "SUBMaster_NM_Table")
                 Assert.Equal(99999, gintIni処理店舗)
                 Assert.Equal(42L, glngIni担当者)
                 Assert.Equal("サンプル商事株式会社", gstrSysNM)
