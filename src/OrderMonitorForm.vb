@@ -898,13 +898,11 @@ Public Class OrderMonitorForm
     ''' no arguments, Split returns one empty field, so entry 1 becomes empty.
     ''' </summary>
     Private Sub subＣｏｍｍａｎｄ項目定義変換処理(ByVal strData() As String)
-        Dim i_dx As Integer
-        Dim dataLen As Integer = 0
+        Dim i As Integer
         'strDataの内容の数だけ、以下の処理を繰り返す
 
-        Dim upperBound_i As Integer = strData.GetUpperBound(0)           'ADD 2015.02.12
-        For i_dx = dataLen To upperBound_i
-            Select Case i_dx
+        For i = 0 To strData.GetUpperBound(0)           'ADD 2015.02.12
+            Select Case i
                 Case 0
                     gudtCommandData(1).mstrCommand = strData(0)
                 Case 1
@@ -974,7 +972,6 @@ Public Class OrderMonitorForm
     End Sub
     Private Sub subGetBumonNM()
         Dim paraPRIMARY_KEY(0) As DataColumn
-        Dim strWhere As String = ""
 
         ' Each lookup table is keyed on integer CD with a name in NM. The columns are added here,
         ' so this must not run twice on one table.
@@ -989,7 +986,6 @@ Public Class OrderMonitorForm
     End Sub
     Private Sub subGetSiireNM()
         Dim paraPRIMARY_KEY(0) As DataColumn
-        Dim strWhere As String = ""
 
         paraPRIMARY_KEY(0) = gdtbSiire.Columns.Add("CD", GetType(Integer))
         gdtbSiire.PrimaryKey = paraPRIMARY_KEY
@@ -1008,7 +1004,6 @@ Public Class OrderMonitorForm
     End Sub
     Private Sub subGetMakerNM()
         Dim paraPRIMARY_KEY(0) As DataColumn
-        Dim strWhere As String = ""
 
         paraPRIMARY_KEY(0) = gdtbMaker.Columns.Add("CD", GetType(Integer))
         gdtbMaker.PrimaryKey = paraPRIMARY_KEY
@@ -1021,7 +1016,6 @@ Public Class OrderMonitorForm
     End Sub
     Private Sub subGetColorNM()
         Dim paraPRIMARY_KEY(0) As DataColumn
-        Dim strWhere As String = ""
 
         paraPRIMARY_KEY(0) = gdtbColor.Columns.Add("CD", GetType(Integer))
         gdtbColor.PrimaryKey = paraPRIMARY_KEY
@@ -1043,7 +1037,6 @@ Public Class OrderMonitorForm
     End Sub
     Private Sub subGetsizeNM()
         Dim paraPRIMARY_KEY(0) As DataColumn
-        Dim strWhere As String = ""
 
         paraPRIMARY_KEY(0) = gdtbSize.Columns.Add("CD", GetType(Integer))
         gdtbSize.PrimaryKey = paraPRIMARY_KEY
@@ -1061,7 +1054,6 @@ Public Class OrderMonitorForm
     End Sub
     Private Sub subGetkisetuNM()
         Dim paraPRIMARY_KEY(0) As DataColumn
-        Dim strWhere As String = ""
 
         paraPRIMARY_KEY(0) = gdtbkisetu.Columns.Add("CD", GetType(Integer))
         gdtbkisetu.PrimaryKey = paraPRIMARY_KEY
@@ -1104,11 +1096,8 @@ Public Class OrderMonitorForm
     '//-- Frm_Disp_New_Go処理--//(個別コントロールの初期処理)
     Public Sub gFrmプリント範囲_Disp_New_Go()            '' _DISP_NEW
 
-        Dim intSTART_Date As Integer ''2010/10/28
-
         With gFrmプリント範囲
 
-            intSTART_Date = CInt(Format(Now.AddYears(-1), "yyyyMMdd"))
             ' Both date boxes start at gintSTART_Date in 0000/00/00 form. Example: 12345678 shows
             ' as 1234/56/78.
             .txt日付From.Text = Format(gintSTART_Date, "0000/00/00")
@@ -1140,14 +1129,11 @@ Public Class OrderMonitorForm
     '//-- Frm_txt_chg処理--//
     Public Sub gFrmプリント範囲_TxtChg(ByVal e As Integer)
 
-        Dim frmRange As Frmプリント範囲.mFrmプリント範囲 = gFrmプリント範囲
         Select Case e              ''intFNC_KEY 
 
             Case Else
 
         End Select
-
-        frmRange = Nothing
 
     End Sub
 
@@ -2589,24 +2575,18 @@ Public Class OrderMonitorForm
         Dim strDataSort_A As String = " TENPO , SDATE , SIIRE , DENP , MGYO "                     'ADD ソート項目追加
         Dim intDATE_F As Integer   'ADD 2011/06/17
         Dim intDATE_T As Integer   'ADD 2011/06/17
-        Dim intBumon_F As Integer      ' ADD 2013/11/15 ORA-06502エラー対応
-        Dim intBumon_T As Integer      ' ADD 2013/11/15 ORA-06502エラー対応
         Dim intMaker_F As Integer      ' ADD 2013/11/15 ORA-06502エラー対応
         Dim intMaker_T As Integer      ' ADD 2013/11/15 ORA-06502エラー対応
-        Dim intMD_YES_NO As Integer    ' ADD 2013/11/15 ORA-06502エラー対応
-        Dim intCnt As Integer          ' ADD 2013/11/15 ORA-06502エラー対応
-        Dim intSIZEC As Integer       ' ADD 2014/08/04
+        Dim intMaker As Integer        ' ADD 2013/11/15 ORA-06502エラー対応
 
         Fncデータ取得実行 = True
 
-        intSIZEC = 0                 ' ADD 2014/08/04
         'start
         intDATE_F = CInt(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))
         intDATE_T = CInt(Replace(gFrmプリント範囲.txt日付To.Text, "/", ""))
         'end
         intMaker_F = CInt(gFrmプリント範囲.txtメーカーFrom.Text)        ' ADD 2013/11/15 ORA-06502エラー対応
         intMaker_T = CInt(gFrmプリント範囲.txtメーカーTo.Text)          ' ADD 2013/11/15 ORA-06502エラー対応
-        intMD_YES_NO = 0                                                ' ADD 2013/11/15 ORA-06502エラー対応
         'ADD START 2012/02/27
         gblnChk1_1 = gFrmプリント範囲.chk1_1.Checked
         gblnChk1_2 = gFrmプリント範囲.chk1_2.Checked
@@ -2737,8 +2717,8 @@ Public Class OrderMonitorForm
             For Each drv_A As DataRowView In dtvw_A
 
                 '絞込を行う
-                intCnt = CInt(drv_A.Row("MAKER"))            'MAKER用数値チェック     ADD 2013/11/15 ORA-06502エラー対応
-                If intCnt >= intMaker_F And intCnt <= intMaker_T Then
+                intMaker = CInt(drv_A.Row("MAKER"))          'MAKER用数値チェック     ADD 2013/11/15 ORA-06502エラー対応
+                If intMaker >= intMaker_F And intMaker <= intMaker_T Then
                     dtb_A.ImportRow(drv_A.Row)
                 End If
 
