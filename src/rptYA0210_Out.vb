@@ -7,15 +7,15 @@ Public Class RptYA0210_Out
     Inherits DataDynamics.ActiveReports.ActiveReport
     '明細行カウンタ
     Dim mintI As Integer = 0
-    '仮
-    Dim i As Integer = 1
+    'ZEBRA印字用カウンタ
+    Dim mintZebra As Integer = 1
 
     '行番号（ダミーの行番号）
     Dim mintGyo As Integer
     '明細行数
     Dim mintDataMax As Integer
     '初期データMAX
-    Dim mintDitailMax As Integer = gdtbMain.Rows.Count
+    Dim mintDetailMax As Integer = gdtbMain.Rows.Count
     '最大行数
     Dim mintMaxPage As Integer
 
@@ -460,7 +460,7 @@ Public Class RptYA0210_Out
 
 
         ' Restarts the stripe counter and the page and line counters for this run.
-        i = 0
+        mintZebra = 0
         mintPage = 0
         mintGyo = 0
         mbln1LinePrint = True
@@ -479,14 +479,14 @@ Public Class RptYA0210_Out
         lblTenpo.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm1
 
         'プログレスバー用
-        gcntFP.mcntFPintPbar(0) = mintDitailMax
+        gcntFP.mcntFPintPbar(0) = mintDetailMax
 
     End Sub
 
-    Private Sub RptYA0210_Out2_FetchData(ByVal sender As System.Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub RptYA0210_Out_FetchData(ByVal sender As System.Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
 
         '最後の行まで来たら処理は終了
-        If mintI > mintDitailMax - 1 Then
+        If mintI > mintDetailMax - 1 Then
             ' Leaving here skips Rows(mintI), which would be past the last row.
             eArgs.EOF = True
             Exit Sub
@@ -729,12 +729,12 @@ Public Class RptYA0210_Out
         Me.Detail.AddBookmark("(店舗：" & Me.lblTENPOCD.Text & ")" & Me.lblTENPONM.Text & "\(発注日付：" & Me.lblSDATE.Text & ")\(発注先：" & Me.lblSIIRE.Text & ")" & Me.lblSIIRENm.Text & "\(伝票番号：" & Me.lblDENP.Text & ")")
 
         '背景色
-        If i Mod 2 = 0 Then
+        If mintZebra Mod 2 = 0 Then
             Detail.BackColor = System.Drawing.Color.White
         Else
             Detail.BackColor = System.Drawing.Color.WhiteSmoke
         End If
-        i += 1
+        mintZebra += 1
     End Sub
 
     ''' <summary>
@@ -743,7 +743,7 @@ Public Class RptYA0210_Out
     ''' </summary>
     Private Sub GrpHDENP_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpHDENP.BeforePrint
         'ZEBRA印字用カウンタの初期
-        i = 1
+        mintZebra = 1
 
     End Sub
 
@@ -761,7 +761,7 @@ Public Class RptYA0210_Out
         Dim dtbtitle_New As DataTable
 
         'タイトル行テーブル初期設定
-        Call subdtbTilet_New_Set(dtbTitle)
+        Call subdtbTitle_New_Set(dtbTitle)
 
         ' Starts at -1 so that after n rows have been added intMax equals n - 1, the index of the
         ' last row and the upper bound Sub検索条件設定 loops to. Example: three conditions leave intMax
@@ -915,7 +915,7 @@ Public Class RptYA0210_Out
     '''     タイトル行テーブル初期設定処理
     ''' </summary>
     ''' <param name="dtbTitle">[intMax]タイトル行が格納されるテーブル(ByRef)</param>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
         ' Meant for a new table. Clear removes rows only, so calling this twice on one table
         ' throws on the duplicate column names.
         With dtbtitle
@@ -948,15 +948,13 @@ Public Class RptYA0210_Out
     ''' </summary>
     ''' <param name="dtbTItle">[IN]    </param>
     ''' <param name="intMax">  [OUT]条件数(ref)</param>
-    Private Sub Sub検索条件格納(ByRef dtbTitle As DataTable, ByRef intJ As Integer)
+    Private Sub Sub検索条件格納(ByRef dtbTitle As DataTable, ByRef intMax As Integer)
 
         Dim drw As DataRow
-        ' This local i shadows the class field i that drives the stripes, so the loop leaves the
-        ' stripe counter untouched.
         Dim i As Integer
 
         ' Items 1 to 23 are fixed slots in gFrmプリント範囲.gudt項目Data. Each adds a row only when its
-        ' flag is 1, and some also on flag 10 or 11. intJ grows by one per added row, so it always
+        ' flag is 1, and some also on flag 10 or 11. intMax grows by one per added row, so it always
         ' holds the last row index.
         For i = 1 To 23
             With gFrmプリント範囲
@@ -966,7 +964,7 @@ Public Class RptYA0210_Out
                         ' 99999. In the second case only From is stored. A flag of 10 or 11 together
                         ' with a value other than 99999 adds both this row and the one below.
                         If .gudt項目Data(i).mintFlag = 1 Or gintIni処理店舗 <> 99999 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -985,7 +983,7 @@ Public Class RptYA0210_Out
                         End If
 
                         If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 11 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1002,7 +1000,7 @@ Public Class RptYA0210_Out
                         ' This item is keyed on the year-month label's visibility on the form, not
                         ' on the item flag.
                         If gFrmプリント範囲.lbl年月.Visible Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1019,7 +1017,7 @@ Public Class RptYA0210_Out
 
                     Case 3
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1039,7 +1037,7 @@ Public Class RptYA0210_Out
 
                     Case 4 '大分類
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1057,7 +1055,7 @@ Public Class RptYA0210_Out
 
                     Case 5 '中分類
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1074,7 +1072,7 @@ Public Class RptYA0210_Out
 
                     Case 6
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1093,7 +1091,7 @@ Public Class RptYA0210_Out
                         ' Flags 10 and 11 print the fixed text 自由選択 with no range, in place of
                         ' From and To.
                         If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 11 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1108,7 +1106,7 @@ Public Class RptYA0210_Out
 
                     Case 7
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1125,7 +1123,7 @@ Public Class RptYA0210_Out
                         End If
 
                         If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 11 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1140,7 +1138,7 @@ Public Class RptYA0210_Out
 
                     Case 8
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1157,7 +1155,7 @@ Public Class RptYA0210_Out
                         End If
 
                         If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 11 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1171,7 +1169,7 @@ Public Class RptYA0210_Out
                         End If
                     Case 9
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1189,7 +1187,7 @@ Public Class RptYA0210_Out
 
                     Case 10
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1207,7 +1205,7 @@ Public Class RptYA0210_Out
 
                     Case 11
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1225,7 +1223,7 @@ Public Class RptYA0210_Out
 
                     Case 12
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1243,7 +1241,7 @@ Public Class RptYA0210_Out
 
                     Case 13
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1258,7 +1256,7 @@ Public Class RptYA0210_Out
                         End If
                     Case 14
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1274,7 +1272,7 @@ Public Class RptYA0210_Out
 
                     Case 15
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1290,7 +1288,7 @@ Public Class RptYA0210_Out
 
                     Case 16
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1307,7 +1305,7 @@ Public Class RptYA0210_Out
                         End If
                     Case 17
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1324,7 +1322,7 @@ Public Class RptYA0210_Out
                         End If
                     Case 18
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1341,7 +1339,7 @@ Public Class RptYA0210_Out
                         End If
                     Case 19 '季節
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1357,7 +1355,7 @@ Public Class RptYA0210_Out
                         End If
 
                         If .gudt項目Data(i).mintFlag = 10 Or .gudt項目Data(i).mintFlag = 11 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1371,7 +1369,7 @@ Public Class RptYA0210_Out
                         End If
                     Case 20
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1388,7 +1386,7 @@ Public Class RptYA0210_Out
 
                     Case 21
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1405,7 +1403,7 @@ Public Class RptYA0210_Out
 
                     Case 22
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1423,7 +1421,7 @@ Public Class RptYA0210_Out
 
                     Case 23
                         If .gudt項目Data(i).mintFlag = 1 Then
-                            intJ = intJ + 1
+                            intMax = intMax + 1
                             drw = dtbTitle.NewRow
 
                             'タイトル行取り込み
@@ -1452,15 +1450,12 @@ Public Class RptYA0210_Out
     Private Sub Sub検索条件設定(ByVal dtbTitle As DataTable, ByVal intmax As Integer)
 
         Dim drw As DataRow
-        ' Local i again shadows the stripe counter field.
         Dim i As Integer
-
-        i = 0
 
         ' i runs from 0 to intmax, the last row index. With no conditions intmax stays -1 and the
         ' loop does not run. Only indexes 0 to 9 have label slots, so an eleventh or later
         ' condition is read but never shown.
-        For i = i To intmax
+        For i = 0 To intmax
             ' Rows are in ascending POSY order because of the import in sub検索条件設定処理.
             drw = dtbTitle.Rows(i)
 
