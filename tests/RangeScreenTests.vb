@@ -1,4 +1,4 @@
-''' <summary>The range screen (jobs 1, 2, 9, 10 and 13) as OrderMonitorForm's Shown shows it.</summary>
+''' <summary>The range screen as OrderMonitorForm's Shown shows it.</summary>
 Public Class RangeScreenTests
     Friend mhost As OrderMonitorForm
 
